@@ -32,7 +32,7 @@ Public Class Form1
 
         ' The build check matches the Windows 7 Release Candidate message. Closing here skips all
         ' file work.
-        If System.Environment.OSVersion.Version.Build < 8170 Then
+        If System.Environment.OSVersion.Version.Build < 7100 Then
             MsgBox("My GALDAVO Start Button requires Windows 7 Release Candidate or later versions of Windows.")
             Me.Close()
             Exit Sub
@@ -170,7 +170,7 @@ Public Class Form1
         If System.IO.File.Exists(imageres & ".bak") = True Then
             CopyRename(imageres, imageres & ".bak", tempdir, "ImageRes.dll.mui")
         Else
-            CopyRename(windir & "\ImageRes.dll", "ImageRes.dll.mui" & imageres, True)
+            CopyRename(windir & "\ImageRes.dll", imageres, True)
         End If
         My_GALDAVO_Start_Button.ProgressForm.ProgressBar1.Value += 1
         Application.DoEvents()
