@@ -90,7 +90,7 @@ Public Class ImageResource
     End Sub
 
     Private Shared Function Align(ByVal value As Integer, ByVal alignment As Integer) As Integer
-        Return (value + alignment - 1) \ alignment * alignment
+        Return ((value + alignment - 1) \ alignment) * alignment
     End Function
 
     Private Shared Function Child(ByVal directory As Dictionary(Of ResourceId, Object), ByVal key As ResourceId) As Dictionary(Of ResourceId, Object)
