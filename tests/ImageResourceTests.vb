@@ -50,7 +50,7 @@ Public Class ImageResourceTests
 
     <Fact>
     Public Sub LoadFromThrowsForAnIdThatIsNotThere()
-        Assert.ThrowsAny(Of Exception)(Sub() Bytes(CopyOfMui(), 7454))
+        Assert.Throws(Of KeyNotFoundException)(Sub() Bytes(CopyOfMui(), 7454))
     End Sub
 
     ''' <summary>GNU ld wrote 0xFB4D into the stand-in's header when it linked it.</summary>
