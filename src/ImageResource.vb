@@ -52,7 +52,13 @@ Public Class ImageResource
     ''' </summary>
     Public Sub SaveTo(ByVal file As String)
         Dim image As Byte() = System.IO.File.ReadAllBytes(file)
-        Dim start As Integer = ResourceOffset(image)
+        Dim directoryEntry As Integer = DataDirectoryEntry(image)
+        Dim directoryRva As UInteger = BitConverter.ToUInt32(image, directoryEntry)
+        Dim header As Integer = SectionHeaderOf(image, directoryRva)
+        Dim sectionRva As UInteger = BitConverter.ToUInt32(image, header + 12)
+        Dim rawSize As Integer = BitConverter.ToInt32(image, header + 16)
+        Dim rawStart As Integer = BitConverter.ToInt32(image, header + 20)
+        Dim start As Integer = rawStart + CInt(directoryRva - sectionRva)
         Dim root As Dictionary(Of ResourceId, Object) = ReadDirectory(image, start, 0)
         Dim languages As Dictionary(Of ResourceId, Object) = Child(Child(root, type), name)
         If languages.ContainsKey(language) Then
@@ -61,16 +67,9 @@ Public Class ImageResource
             languages(language) = New ResourceData With {.Bytes = data}
         End If
 
-        Dim header As Integer = ResourceSectionHeader(image)
-        Dim directoryEntry As Integer = DataDirectoryEntry(image)
-        Dim directoryRva As UInteger = BitConverter.ToUInt32(image, directoryEntry)
-        Dim sectionRva As UInteger = BitConverter.ToUInt32(image, header + 12)
-        Dim rawSize As Integer = BitConverter.ToInt32(image, header + 16)
-        Dim rawStart As Integer = BitConverter.ToInt32(image, header + 20)
         Dim section As Byte() = BuildSection(root, directoryRva)
         Dim needed As Integer = CInt(directoryRva - sectionRva) + section.Length
-
-        Dim optionalHeader As Integer = BitConverter.ToInt32(image, &H3C) + 24
+        Dim optionalHeader As Integer = OptionalHeaderOffset(image)
         Dim isLast As Boolean = header = optionalHeader + BitConverter.ToUInt16(image, optionalHeader - 4) + 40 * (BitConverter.ToUInt16(image, optionalHeader - 18) - 1)
         Dim newRawSize As Integer = rawSize
         If isLast Then newRawSize = Math.Max(rawSize, Align(needed, BitConverter.ToInt32(image, optionalHeader + 36)))
@@ -98,15 +97,19 @@ Public Class ImageResource
         Return directory(key)
     End Function
 
+    Private Shared Function OptionalHeaderOffset(ByVal image As Byte()) As Integer
+        Return BitConverter.ToInt32(image, &H3C) + 24
+    End Function
+
     ''' <summary>The file offset of the resource entry in the optional header's data directory.</summary>
     Private Shared Function DataDirectoryEntry(ByVal image As Byte()) As Integer
-        Dim optionalHeader As Integer = BitConverter.ToInt32(image, &H3C) + 24
+        Dim optionalHeader As Integer = OptionalHeaderOffset(image)
         Return optionalHeader + If(BitConverter.ToUInt16(image, optionalHeader) = &H20B, 112, 96) + 2 * 8
     End Function
 
     ''' <summary>The file offset of the header of the section that holds the address.</summary>
     Private Shared Function SectionHeaderOf(ByVal image As Byte(), ByVal rva As UInteger) As Integer
-        Dim optionalHeader As Integer = BitConverter.ToInt32(image, &H3C) + 24
+        Dim optionalHeader As Integer = OptionalHeaderOffset(image)
         Dim first As Integer = optionalHeader + BitConverter.ToUInt16(image, optionalHeader - 4)
         For index As Integer = 0 To BitConverter.ToUInt16(image, optionalHeader - 18) - 1
             Dim header As Integer = first + 40 * index
@@ -115,10 +118,6 @@ Public Class ImageResource
             If rva >= address AndAlso rva < address + size Then Return header
         Next
         Throw New InvalidDataException("No section holds the address " & rva & ".")
-    End Function
-
-    Private Shared Function ResourceSectionHeader(ByVal image As Byte()) As Integer
-        Return SectionHeaderOf(image, BitConverter.ToUInt32(image, DataDirectoryEntry(image)))
     End Function
 
     Private Shared Function FileOffset(ByVal image As Byte(), ByVal rva As UInteger) As Integer
