@@ -97,7 +97,8 @@ Public Class ImageResource
         Return directory(key)
     End Function
 
-    Private Shared Function OptionalHeaderOffset(ByVal image As Byte()) As Integer
+    ''' <summary>The file offset of the optional header, which follows the PE signature and file header.</summary>
+    Friend Shared Function OptionalHeaderOffset(ByVal image As Byte()) As Integer
         Return BitConverter.ToInt32(image, &H3C) + 24
     End Function
 

@@ -11,7 +11,7 @@ Public Class RestoreDefaultDesktop
     ''' </summary>
     Public Shared Sub Scan(ByVal file As String)
         Dim bytes As Byte() = System.IO.File.ReadAllBytes(file)
-        Dim checksumOffset As Integer = BitConverter.ToInt32(bytes, &H3C) + 24 + 64
+        Dim checksumOffset As Integer = ImageResource.OptionalHeaderOffset(bytes) + 64
         Dim sum As ULong = 0
         For i As Integer = 0 To bytes.Length - 1 Step 2
             If i = checksumOffset OrElse i = checksumOffset + 2 Then Continue For

@@ -2,16 +2,6 @@ Public Class ImageResourceTests
 
     Private ReadOnly ids As UInteger() = {7455, 7458, 7467, 7473, 7476, 7470, 7464, 7479, 7461, 7376, 7355, 7352, 7361, 7367, 7370, 7364, 7358, 7373, 7304}
 
-    Private Shared Function Resource(ByVal id As UInteger) As ImageResource
-        Return New ImageResource(New ResourceId("RESOURCE_TYPE"), New ResourceId(id), 1033)
-    End Function
-
-    Private Shared Function Bytes(ByVal file As String, ByVal id As UInteger) As Byte()
-        Dim loaded As ImageResource = Resource(id)
-        loaded.LoadFrom(file)
-        Return loaded.GetBytes()
-    End Function
-
     ''' <summary>Saves data under id and checks that it reads back and the stand-in's pictures stay.</summary>
     Private Function SaveAndCheck(ByVal id As UInteger, ByVal data As Byte()) As String
         Dim file As String = CopyOfMui()
@@ -19,7 +9,7 @@ Public Class ImageResourceTests
         For Each other As UInteger In ids
             before(other) = Bytes(file, other)
         Next
-        Dim saved As ImageResource = Resource(id)
+        Dim saved As New ImageResource(New ResourceId("RESOURCE_TYPE"), New ResourceId(id), 1033)
         saved.SetBytes(data)
         saved.SaveTo(file)
         Assert.Equal(data, Bytes(file, id))

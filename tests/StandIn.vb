@@ -28,10 +28,15 @@ Module StandIn
         Return windir
     End Function
 
-    Public Function Picture(ByVal file As String, ByVal id As UInteger) As Bitmap
+    ''' <summary>The data of RESOURCE_TYPE id, language 1033, in file.</summary>
+    Public Function Bytes(ByVal file As String, ByVal id As UInteger) As Byte()
         Dim resource As New ImageResource(New ResourceId("RESOURCE_TYPE"), New ResourceId(id), 1033)
         resource.LoadFrom(file)
-        Return New Bitmap(New MemoryStream(resource.GetBytes()))
+        Return resource.GetBytes()
+    End Function
+
+    Public Function Picture(ByVal file As String, ByVal id As UInteger) As Bitmap
+        Return New Bitmap(New MemoryStream(Bytes(file, id)))
     End Function
 
 End Module
