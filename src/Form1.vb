@@ -52,9 +52,10 @@ Public Class Form1
         End If
 
         ' Every branch reads the registry again. When the value is absent the default 0 applies
-        ' and the first branch is taken. A value outside 0–8 keeps the field defaults 7461 and
-        ' 7361.
-        If My.Computer.Registry.GetValue("HKEY_CURRENT_USER\Control Panel\Desktop", "PreferredUILanguages", 0) = 0 Then
+        ' and the 0 branch is taken. A list of language names (a multi-string value) or a value
+        ' outside 0–8 keeps the field defaults 7461 and 7361.
+        If TypeOf My.Computer.Registry.GetValue("HKEY_CURRENT_USER\Control Panel\Desktop", "PreferredUILanguages", 0) Is String() Then
+        ElseIf My.Computer.Registry.GetValue("HKEY_CURRENT_USER\Control Panel\Desktop", "PreferredUILanguages", 0) = 0 Then
             userpictureresourceid = 7455
             recyclebinresourceid = 7376
         ElseIf My.Computer.Registry.GetValue("HKEY_CURRENT_USER\Control Panel\Desktop", "PreferredUILanguages", 0) = 1 Then
@@ -103,7 +104,7 @@ Public Class Form1
         ' Previews are scaled to 86 with True. The write path uses False for the pictures stored
         ' in the file.
         PictureBox1.Image = Resizer.ResizeImage(Image.FromFile(temp), 86, 86, True)
-        PictureBox2.Image = Resizer.ResizeImage(Image.FromFile(recyclebin), 86, 86, True)
+        PictureBox2.Image = Resizer.ResizeImage(Image.FromStream(New MemoryStream(File.ReadAllBytes(recyclebin))), 86, 86, True)
         PictureBox3.Image = Resizer.ResizeImage(Image.FromFile(defaultuserpicture), 86, 86, True)
 
     End Sub
@@ -209,7 +210,7 @@ Public Class Form1
         resource.LoadFrom(imageres)
         File.WriteAllBytes(defaultuserpicture, resource.GetBytes())
         PictureBox1.Image = Resizer.ResizeImage(Image.FromFile(temp), 86, 86, True)
-        PictureBox2.Image = Resizer.ResizeImage(Image.FromFile(recyclebin), 86, 86, True)
+        PictureBox2.Image = Resizer.ResizeImage(Image.FromStream(New MemoryStream(File.ReadAllBytes(recyclebin))), 86, 86, True)
         PictureBox3.Image = Resizer.ResizeImage(Image.FromFile(defaultuserpicture), 86, 86, True)
         Me.Enabled = True
     End Sub
@@ -347,7 +348,7 @@ Public Class Form1
                     ' Recycle bin sizes 443, 344 and 246 go to recyclebinresourceid, id-1 and
                     ' id-2.
                     temp18 = New ImageResource(New ResourceId("RESOURCE_TYPE"), New ResourceId(CUInt(recyclebinresourceid)), 1033)
-                    Resizer.ResizeImage(Image.FromFile(recyclebin), 443, 443, False).Save(Backup2 & "_recycle443", System.Drawing.Imaging.ImageFormat.Png)
+                    Resizer.ResizeImage(Image.FromStream(New MemoryStream(File.ReadAllBytes(recyclebin))), 443, 443, False).Save(Backup2 & "_recycle443", System.Drawing.Imaging.ImageFormat.Png)
                     temp18.SetBytes(File.ReadAllBytes(Backup2 & "_recycle443"))
                     temp18.SetName(New ResourceId(CUInt(recyclebinresourceid)))
                     temp18.SaveTo(Backup)
@@ -360,7 +361,7 @@ Public Class Form1
                 'Add custom recyclebin(344 by 344)
                 Try
                     temp18 = New ImageResource(New ResourceId("RESOURCE_TYPE"), New ResourceId(CUInt(recyclebinresourceid - 1)), 1033)
-                    Resizer.ResizeImage(Image.FromFile(recyclebin), 344, 344, False).Save(Backup2 & "_recycle344", System.Drawing.Imaging.ImageFormat.Png)
+                    Resizer.ResizeImage(Image.FromStream(New MemoryStream(File.ReadAllBytes(recyclebin))), 344, 344, False).Save(Backup2 & "_recycle344", System.Drawing.Imaging.ImageFormat.Png)
                     temp18.SetBytes(File.ReadAllBytes(Backup2 & "_recycle344"))
                     temp18.SetName(New ResourceId(CUInt(recyclebinresourceid - 1)))
                     temp18.SaveTo(Backup)
@@ -373,7 +374,7 @@ Public Class Form1
                 'Add custom recyclebin(246 by 246)
                 Try
                     temp18 = New ImageResource(New ResourceId("RESOURCE_TYPE"), New ResourceId(CUInt(recyclebinresourceid - 2)), 1033)
-                    Resizer.ResizeImage(Image.FromFile(recyclebin), 246, 246, False).Save(Backup2 & "_recycle246", System.Drawing.Imaging.ImageFormat.Png)
+                    Resizer.ResizeImage(Image.FromStream(New MemoryStream(File.ReadAllBytes(recyclebin))), 246, 246, False).Save(Backup2 & "_recycle246", System.Drawing.Imaging.ImageFormat.Png)
                     temp18.SetBytes(File.ReadAllBytes(Backup2 & "_recycle246"))
                     temp18.SetName(New ResourceId(CUInt(recyclebinresourceid - 2)))
                     temp18.SaveTo(Backup)
@@ -392,8 +393,8 @@ Public Class Form1
             CopyRename(imageres, Backup, tempdir, "ImageRes.dll.mui")
             My_GALDAVO_Start_Button.ProgressForm.ProgressBar1.Value += 1
             Application.DoEvents()
-        Catch
-
+        Catch ex As Exception
+            MsgBox(ex.Message, MsgBoxStyle.Critical, Nothing)
         End Try
 
         ' This sits after the Catch, so explorer is restarted even if the backup or any write
@@ -429,22 +430,21 @@ Public Class Form1
         resource.LoadFrom(imageres)
         File.WriteAllBytes(defaultuserpicture, resource.GetBytes())
         PictureBox1.Image = Resizer.ResizeImage(Image.FromFile(temp), 86, 86, True)
-        PictureBox2.Image = Resizer.ResizeImage(Image.FromFile(recyclebin), 86, 86, True)
+        PictureBox2.Image = Resizer.ResizeImage(Image.FromStream(New MemoryStream(File.ReadAllBytes(recyclebin))), 86, 86, True)
         PictureBox3.Image = Resizer.ResizeImage(Image.FromFile(defaultuserpicture), 86, 86, True)
         Me.Enabled = True
     End Sub
 
 
     ''' <summary>
-    ''' A chosen color becomes a solid 443x443 picture, the largest recycle bin size. A fresh
-    ''' timestamped name avoids writing to a file that Image.FromFile still holds open for the
-    ''' current preview.
+    ''' A chosen color becomes a solid 443x443 picture, the largest recycle bin size, under a fresh
+    ''' timestamped name.
     ''' </summary>
     Private Sub ChangeRecyclebin(ByVal sender As Object, ByVal e As System.EventArgs) Handles PictureBox2.Click
         If selectcolor.ShowDialog() = Windows.Forms.DialogResult.OK Then
             recyclebin = tempdir & "\RecycleBin_0x" & Now.TimeOfDay.ToString.Replace(".", String.Empty).Replace(":", String.Empty) & ".png"
             Resizer.ResizeImage(selectcolor.Color, 443, 443).Save(recyclebin, System.Drawing.Imaging.ImageFormat.Png)
-            PictureBox2.Image = Resizer.ResizeImage(Image.FromFile(recyclebin), 86, 86, True)
+            PictureBox2.Image = Resizer.ResizeImage(Image.FromStream(New MemoryStream(File.ReadAllBytes(recyclebin))), 86, 86, True)
         End If
     End Sub
 

@@ -56,6 +56,17 @@ Public Class Form1Tests
             Assert.True(image.Width <= 86 AndAlso image.Height <= 86 AndAlso Math.Max(image.Width, image.Height) = 86)
             Assert.Equal(Center(Picture(live, preview.Item2)), Center(image))
         Next
+
+        ' Windows keeps the chosen display languages as a list of names; the field ids stay.
+        Dim desktop As Microsoft.Win32.RegistryKey = Microsoft.Win32.Registry.CurrentUser.CreateSubKey("Control Panel\Desktop")
+        desktop.SetValue("PreferredUILanguages", {"de-DE"}, Microsoft.Win32.RegistryValueKind.MultiString)
+        Try
+            form = Started()
+        Finally
+            desktop.DeleteValue("PreferredUILanguages")
+        End Try
+        Assert.Equal(Center(Resizer.ResizeImage(Picture(live, 7461UI), 86, 86, True)), Center(CType(form.Controls("PictureBox1"), PictureBox).Image))
+        Assert.Equal(Center(Resizer.ResizeImage(Picture(live, 7361UI), 86, 86, True)), Center(CType(form.Controls("PictureBox2"), PictureBox).Image))
     End Sub
 
     <Fact>
