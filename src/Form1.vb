@@ -162,7 +162,7 @@ Public Class Form1
         Application.DoEvents()
         'Processes
         For Each pr As Process In Process.GetProcessesByName("explorer")
-            PostMessage(pr.Handle, 1)
+            TerminateProcess(pr.Handle, 1)
             While (pr.HasExited = False)
                 Application.DoEvents()
             End While
@@ -221,7 +221,7 @@ Public Class Form1
         ' file is rewritten.
         Me.Enabled = False
         For Each pr As Process In Process.GetProcessesByName("explorer")
-            PostMessage(pr.Handle, 1)
+            TerminateProcess(pr.Handle, 1)
             While (pr.HasExited = False)
                 Application.DoEvents()
             End While

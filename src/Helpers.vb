@@ -33,8 +33,8 @@ Public Module Helpers
     End Sub
 
     ''' <summary>Ends the process with the exit code.</summary>
-    <DllImport("kernel32.dll", EntryPoint:="TerminateProcess")>
-    Public Function PostMessage(ByVal hProcess As IntPtr, ByVal uExitCode As UInteger) As <MarshalAs(UnmanagedType.Bool)> Boolean
+    <DllImport("kernel32.dll")>
+    Public Function TerminateProcess(ByVal hProcess As IntPtr, ByVal uExitCode As UInteger) As <MarshalAs(UnmanagedType.Bool)> Boolean
     End Function
 
     <DllImport("dwmapi.dll")>
