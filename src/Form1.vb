@@ -235,7 +235,7 @@ Public Class Form1
         My_GALDAVO_Start_Button.ProgressForm.ProgressBar1.Value += 1
         Application.DoEvents()
         Try
-            Dim Backup As String = tempdir & "\backup.dll.0x" & Now.TimeOfDay.ToString.Replace(".", String.Empty).Replace(":", String.Empty) & ".mui"
+            Dim EditedCopy As String = tempdir & "\backup.dll.0x" & Now.TimeOfDay.ToString.Replace(".", String.Empty).Replace(":", String.Empty) & ".mui"
             ' The .bak file is created only once, so it keeps the file as it was before the first
             ' write. Later writes never overwrite it, and restore copies it back.
             If System.IO.File.Exists(imageres & ".bak") = False Then
@@ -243,22 +243,22 @@ Public Class Form1
             End If
             ' All edits go to this timestamped copy in tempdir. The live file is only replaced by
             ' CopyRename near the end.
-            File.Copy(imageres, Backup)
+            File.Copy(imageres, EditedCopy)
             ' This is a base name. Each size appends its own suffix, for example "_user86".
-            Dim Backup2 As String = tempdir & "\backup.bmp.0x" & Now.TimeOfDay.ToString.Replace(".", String.Empty).Replace(":", String.Empty) & ".png"
+            Dim ResizedPicture As String = tempdir & "\backup.bmp.0x" & Now.TimeOfDay.ToString.Replace(".", String.Empty).Replace(":", String.Empty) & ".png"
 
             'Add user picture
-            Dim temp18 As New ImageResource(New ResourceId("RESOURCE_TYPE"), New ResourceId(CUInt(userpictureresourceid)), 1033)
+            Dim pictureresource As New ImageResource(New ResourceId("RESOURCE_TYPE"), New ResourceId(CUInt(userpictureresourceid)), 1033)
             ' If the source file is missing, all three user sizes are skipped and the resource is
             ' left as it was.
             If File.Exists(temp) Then
 
                 'Add user picture(86 by 86)
                 Try
-                    Resizer.ResizeImage(Image.FromFile(temp), 86, 86, False).Save(Backup2 & "_user86", System.Drawing.Imaging.ImageFormat.Png)
-                    temp18.SetBytes(File.ReadAllBytes(Backup2 & "_user86"))
-                    temp18.SetName(New ResourceId(CUInt(userpictureresourceid)))
-                    temp18.SaveTo(Backup)
+                    Resizer.ResizeImage(Image.FromFile(temp), 86, 86, False).Save(ResizedPicture & "_user86", System.Drawing.Imaging.ImageFormat.Png)
+                    pictureresource.SetBytes(File.ReadAllBytes(ResizedPicture & "_user86"))
+                    pictureresource.SetName(New ResourceId(CUInt(userpictureresourceid)))
+                    pictureresource.SaveTo(EditedCopy)
                     My_GALDAVO_Start_Button.ProgressForm.ProgressBar1.Value += 1
                     Application.DoEvents()
                 Catch
@@ -269,11 +269,11 @@ Public Class Form1
                 Try
                     ' Smaller sizes use the ids just below the main one. With 7461 the 67px
                     ' picture goes to 7460 and the 48px picture to 7459.
-                    temp18 = New ImageResource(New ResourceId("RESOURCE_TYPE"), New ResourceId(CUInt(userpictureresourceid - 1)), 1033)
-                    Resizer.ResizeImage(Image.FromFile(temp), 67, 67, False).Save(Backup2 & "_user67", System.Drawing.Imaging.ImageFormat.Png)
-                    temp18.SetBytes(File.ReadAllBytes(Backup2 & "_user67"))
-                    temp18.SetName(New ResourceId(CUInt(userpictureresourceid - 1)))
-                    temp18.SaveTo(Backup)
+                    pictureresource = New ImageResource(New ResourceId("RESOURCE_TYPE"), New ResourceId(CUInt(userpictureresourceid - 1)), 1033)
+                    Resizer.ResizeImage(Image.FromFile(temp), 67, 67, False).Save(ResizedPicture & "_user67", System.Drawing.Imaging.ImageFormat.Png)
+                    pictureresource.SetBytes(File.ReadAllBytes(ResizedPicture & "_user67"))
+                    pictureresource.SetName(New ResourceId(CUInt(userpictureresourceid - 1)))
+                    pictureresource.SaveTo(EditedCopy)
                     My_GALDAVO_Start_Button.ProgressForm.ProgressBar1.Value += 1
                     Application.DoEvents()
                 Catch
@@ -282,11 +282,11 @@ Public Class Form1
 
                 'Add user picture(48 by 48)
                 Try
-                    temp18 = New ImageResource(New ResourceId("RESOURCE_TYPE"), New ResourceId(CUInt(userpictureresourceid - 2)), 1033)
-                    Resizer.ResizeImage(Image.FromFile(temp), 48, 48, False).Save(Backup2 & "_user48", System.Drawing.Imaging.ImageFormat.Png)
-                    temp18.SetBytes(File.ReadAllBytes(Backup2 & "_user48"))
-                    temp18.SetName(New ResourceId(CUInt(userpictureresourceid - 2)))
-                    temp18.SaveTo(Backup)
+                    pictureresource = New ImageResource(New ResourceId("RESOURCE_TYPE"), New ResourceId(CUInt(userpictureresourceid - 2)), 1033)
+                    Resizer.ResizeImage(Image.FromFile(temp), 48, 48, False).Save(ResizedPicture & "_user48", System.Drawing.Imaging.ImageFormat.Png)
+                    pictureresource.SetBytes(File.ReadAllBytes(ResizedPicture & "_user48"))
+                    pictureresource.SetName(New ResourceId(CUInt(userpictureresourceid - 2)))
+                    pictureresource.SaveTo(EditedCopy)
                     My_GALDAVO_Start_Button.ProgressForm.ProgressBar1.Value += 1
                     Application.DoEvents()
                 Catch
@@ -302,11 +302,11 @@ Public Class Form1
                 Try
                     ' Default picture ids are fixed at 7304, 7299 and 7294 whatever the registry
                     ' branch chose.
-                    temp18 = New ImageResource(New ResourceId("RESOURCE_TYPE"), New ResourceId(7304UI), 1033)
-                    Resizer.ResizeImage(Image.FromFile(defaultuserpicture), 86, 86, False).Save(Backup2 & "_default86", System.Drawing.Imaging.ImageFormat.Png)
-                    temp18.SetBytes(File.ReadAllBytes(Backup2 & "_default86"))
-                    temp18.SetName(New ResourceId(7304UI))
-                    temp18.SaveTo(Backup)
+                    pictureresource = New ImageResource(New ResourceId("RESOURCE_TYPE"), New ResourceId(7304UI), 1033)
+                    Resizer.ResizeImage(Image.FromFile(defaultuserpicture), 86, 86, False).Save(ResizedPicture & "_default86", System.Drawing.Imaging.ImageFormat.Png)
+                    pictureresource.SetBytes(File.ReadAllBytes(ResizedPicture & "_default86"))
+                    pictureresource.SetName(New ResourceId(7304UI))
+                    pictureresource.SaveTo(EditedCopy)
                     My_GALDAVO_Start_Button.ProgressForm.ProgressBar1.Value += 1
                     Application.DoEvents()
                 Catch
@@ -315,11 +315,11 @@ Public Class Form1
 
                 'Add default user picture(67 by 67)
                 Try
-                    temp18 = New ImageResource(New ResourceId("RESOURCE_TYPE"), New ResourceId(7299UI), 1033)
-                    Resizer.ResizeImage(Image.FromFile(defaultuserpicture), 67, 67, False).Save(Backup2 & "_default67", System.Drawing.Imaging.ImageFormat.Png)
-                    temp18.SetBytes(File.ReadAllBytes(Backup2 & "_default67"))
-                    temp18.SetName(New ResourceId(7299UI))
-                    temp18.SaveTo(Backup)
+                    pictureresource = New ImageResource(New ResourceId("RESOURCE_TYPE"), New ResourceId(7299UI), 1033)
+                    Resizer.ResizeImage(Image.FromFile(defaultuserpicture), 67, 67, False).Save(ResizedPicture & "_default67", System.Drawing.Imaging.ImageFormat.Png)
+                    pictureresource.SetBytes(File.ReadAllBytes(ResizedPicture & "_default67"))
+                    pictureresource.SetName(New ResourceId(7299UI))
+                    pictureresource.SaveTo(EditedCopy)
                     My_GALDAVO_Start_Button.ProgressForm.ProgressBar1.Value += 1
                     Application.DoEvents()
                 Catch
@@ -328,11 +328,11 @@ Public Class Form1
 
                 'Add default user picture(48 by 48)
                 Try
-                    temp18 = New ImageResource(New ResourceId("RESOURCE_TYPE"), New ResourceId(7294UI), 1033)
-                    Resizer.ResizeImage(Image.FromFile(defaultuserpicture), 48, 48, False).Save(Backup2 & "_default48", System.Drawing.Imaging.ImageFormat.Png)
-                    temp18.SetBytes(File.ReadAllBytes(Backup2 & "_default48"))
-                    temp18.SetName(New ResourceId(7294UI))
-                    temp18.SaveTo(Backup)
+                    pictureresource = New ImageResource(New ResourceId("RESOURCE_TYPE"), New ResourceId(7294UI), 1033)
+                    Resizer.ResizeImage(Image.FromFile(defaultuserpicture), 48, 48, False).Save(ResizedPicture & "_default48", System.Drawing.Imaging.ImageFormat.Png)
+                    pictureresource.SetBytes(File.ReadAllBytes(ResizedPicture & "_default48"))
+                    pictureresource.SetName(New ResourceId(7294UI))
+                    pictureresource.SaveTo(EditedCopy)
                     My_GALDAVO_Start_Button.ProgressForm.ProgressBar1.Value += 1
                     Application.DoEvents()
                 Catch
@@ -347,11 +347,11 @@ Public Class Form1
                 Try
                     ' Recycle bin sizes 443, 344 and 246 go to recyclebinresourceid, id-1 and
                     ' id-2.
-                    temp18 = New ImageResource(New ResourceId("RESOURCE_TYPE"), New ResourceId(CUInt(recyclebinresourceid)), 1033)
-                    Resizer.ResizeImage(Image.FromStream(New MemoryStream(File.ReadAllBytes(recyclebin))), 443, 443, False).Save(Backup2 & "_recycle443", System.Drawing.Imaging.ImageFormat.Png)
-                    temp18.SetBytes(File.ReadAllBytes(Backup2 & "_recycle443"))
-                    temp18.SetName(New ResourceId(CUInt(recyclebinresourceid)))
-                    temp18.SaveTo(Backup)
+                    pictureresource = New ImageResource(New ResourceId("RESOURCE_TYPE"), New ResourceId(CUInt(recyclebinresourceid)), 1033)
+                    Resizer.ResizeImage(Image.FromStream(New MemoryStream(File.ReadAllBytes(recyclebin))), 443, 443, False).Save(ResizedPicture & "_recycle443", System.Drawing.Imaging.ImageFormat.Png)
+                    pictureresource.SetBytes(File.ReadAllBytes(ResizedPicture & "_recycle443"))
+                    pictureresource.SetName(New ResourceId(CUInt(recyclebinresourceid)))
+                    pictureresource.SaveTo(EditedCopy)
                     My_GALDAVO_Start_Button.ProgressForm.ProgressBar1.Value += 1
                     Application.DoEvents()
                 Catch
@@ -360,11 +360,11 @@ Public Class Form1
 
                 'Add custom recyclebin(344 by 344)
                 Try
-                    temp18 = New ImageResource(New ResourceId("RESOURCE_TYPE"), New ResourceId(CUInt(recyclebinresourceid - 1)), 1033)
-                    Resizer.ResizeImage(Image.FromStream(New MemoryStream(File.ReadAllBytes(recyclebin))), 344, 344, False).Save(Backup2 & "_recycle344", System.Drawing.Imaging.ImageFormat.Png)
-                    temp18.SetBytes(File.ReadAllBytes(Backup2 & "_recycle344"))
-                    temp18.SetName(New ResourceId(CUInt(recyclebinresourceid - 1)))
-                    temp18.SaveTo(Backup)
+                    pictureresource = New ImageResource(New ResourceId("RESOURCE_TYPE"), New ResourceId(CUInt(recyclebinresourceid - 1)), 1033)
+                    Resizer.ResizeImage(Image.FromStream(New MemoryStream(File.ReadAllBytes(recyclebin))), 344, 344, False).Save(ResizedPicture & "_recycle344", System.Drawing.Imaging.ImageFormat.Png)
+                    pictureresource.SetBytes(File.ReadAllBytes(ResizedPicture & "_recycle344"))
+                    pictureresource.SetName(New ResourceId(CUInt(recyclebinresourceid - 1)))
+                    pictureresource.SaveTo(EditedCopy)
                     My_GALDAVO_Start_Button.ProgressForm.ProgressBar1.Value += 1
                     Application.DoEvents()
                 Catch
@@ -373,11 +373,11 @@ Public Class Form1
 
                 'Add custom recyclebin(246 by 246)
                 Try
-                    temp18 = New ImageResource(New ResourceId("RESOURCE_TYPE"), New ResourceId(CUInt(recyclebinresourceid - 2)), 1033)
-                    Resizer.ResizeImage(Image.FromStream(New MemoryStream(File.ReadAllBytes(recyclebin))), 246, 246, False).Save(Backup2 & "_recycle246", System.Drawing.Imaging.ImageFormat.Png)
-                    temp18.SetBytes(File.ReadAllBytes(Backup2 & "_recycle246"))
-                    temp18.SetName(New ResourceId(CUInt(recyclebinresourceid - 2)))
-                    temp18.SaveTo(Backup)
+                    pictureresource = New ImageResource(New ResourceId("RESOURCE_TYPE"), New ResourceId(CUInt(recyclebinresourceid - 2)), 1033)
+                    Resizer.ResizeImage(Image.FromStream(New MemoryStream(File.ReadAllBytes(recyclebin))), 246, 246, False).Save(ResizedPicture & "_recycle246", System.Drawing.Imaging.ImageFormat.Png)
+                    pictureresource.SetBytes(File.ReadAllBytes(ResizedPicture & "_recycle246"))
+                    pictureresource.SetName(New ResourceId(CUInt(recyclebinresourceid - 2)))
+                    pictureresource.SaveTo(EditedCopy)
                     My_GALDAVO_Start_Button.ProgressForm.ProgressBar1.Value += 1
                     Application.DoEvents()
                 Catch
@@ -387,10 +387,10 @@ Public Class Form1
             Application.DoEvents()
 
             ' Runs on the edited copy before it replaces the live file.
-            RestoreDefaultDesktop.Scan(Backup)
+            RestoreDefaultDesktop.Scan(EditedCopy)
 
             ' The edited copy replaces the live ImageRes.dll.mui.
-            CopyRename(imageres, Backup, tempdir, "ImageRes.dll.mui")
+            CopyRename(imageres, EditedCopy, tempdir, "ImageRes.dll.mui")
             My_GALDAVO_Start_Button.ProgressForm.ProgressBar1.Value += 1
             Application.DoEvents()
         Catch ex As Exception
