@@ -19,7 +19,7 @@ Public Class Form1
     ''' The time of day with '.' and ':' removed makes the name unique per run. For example
     ''' 13:39:05.1234567 gives "0x1339051234567.png".
     ''' </summary>
-    Dim temp As String = tempdir & "\0x" & Now.TimeOfDay.ToString.Replace(".", String.Empty).Replace(":", String.Empty) & ".png" 'C:\Users\%User%\AppData\Local\Temp\My GALDAVO Start Button\0x1339.png"
+    Dim userpicture As String = tempdir & "\0x" & Now.TimeOfDay.ToString.Replace(".", String.Empty).Replace(":", String.Empty) & ".png" 'C:\Users\%User%\AppData\Local\Temp\My GALDAVO Start Button\0x1339.png"
     Dim defaultuserpicture As String = tempdir & "\Default_User_0x" & Now.TimeOfDay.ToString.Replace(".", String.Empty).Replace(":", String.Empty) & ".png"
     Dim recyclebin As String = tempdir & "\RecycleBin_0x" & Now.TimeOfDay.ToString.Replace(".", String.Empty).Replace(":", String.Empty) & ".png"
     Dim userpictureresourceid As Integer = 7461
@@ -86,14 +86,14 @@ Public Class Form1
 
         ' The names are rebuilt here so they carry the load time. recyclebin keeps its
         ' field-initializer name.
-        temp = tempdir & "\User_0x" & Now.TimeOfDay.ToString.Replace(".", String.Empty).Replace(":", String.Empty) & ".png"
+        userpicture = tempdir & "\User_0x" & Now.TimeOfDay.ToString.Replace(".", String.Empty).Replace(":", String.Empty) & ".png"
         defaultuserpicture = tempdir & "\RecycleBin_0x" & Now.TimeOfDay.ToString.Replace(".", String.Empty).Replace(":", String.Empty) & ".png"
 
         'Load in pictures
         Dim resource As New ImageResource(New ResourceId("RESOURCE_TYPE"), New ResourceId(CUInt(userpictureresourceid)), 1033)
         ' Every resource is read and written with language 1033.
         resource.LoadFrom(imageres)
-        File.WriteAllBytes(temp, resource.GetBytes())
+        File.WriteAllBytes(userpicture, resource.GetBytes())
         resource = New ImageResource(New ResourceId("RESOURCE_TYPE"), New ResourceId(CUInt(recyclebinresourceid)), 1033)
         resource.LoadFrom(imageres)
         File.WriteAllBytes(recyclebin, resource.GetBytes())
@@ -103,7 +103,7 @@ Public Class Form1
 
         ' Previews are scaled to 86 with True. The write path uses False for the pictures stored
         ' in the file.
-        PictureBox1.Image = Resizer.ResizeImage(Image.FromFile(temp), 86, 86, True)
+        PictureBox1.Image = Resizer.ResizeImage(Image.FromFile(userpicture), 86, 86, True)
         PictureBox2.Image = Resizer.ResizeImage(Image.FromStream(New MemoryStream(File.ReadAllBytes(recyclebin))), 86, 86, True)
         PictureBox3.Image = Resizer.ResizeImage(Image.FromFile(defaultuserpicture), 86, 86, True)
 
@@ -123,7 +123,7 @@ Public Class Form1
             PictureBox1.Image = Resizer.ResizeImage(Image.FromFile(openfile.FileName), 86, 86, True)
             ' From now on WritePictures reads the user's own file. It must still exist when Write
             ' is clicked, or the user sizes are skipped.
-            temp = openfile.FileName
+            userpicture = openfile.FileName
             GLabel7.Text = "Choose User Picture"
         End If
 
@@ -185,12 +185,12 @@ Public Class Form1
         Threading.Thread.Sleep(500)
         Process.Start(windir & "\ie4uinit.exe", "-show")
         ' Start explorer once more only if no explorer process is running by now.
-        Dim msg2rum As Boolean = True
+        Dim noexplorer As Boolean = True
         For Each p As Process In Process.GetProcessesByName("explorer")
-            msg2rum = False
+            noexplorer = False
             Exit For
         Next
-        If msg2rum = True Then
+        If noexplorer = True Then
             Process.Start(windir & "\explorer.exe")
         End If
         My_GALDAVO_Start_Button.ProgressForm.ProgressBar1.Value += 1
@@ -198,18 +198,18 @@ Public Class Form1
         My_GALDAVO_Start_Button.ProgressForm.Label1.Visible = True
         My_GALDAVO_Start_Button.ProgressForm.ProgressBar1.Visible = False
         CreateDirectory(tempdir)
-        temp = tempdir & "\User_0x" & Now.TimeOfDay.ToString.Replace(".", String.Empty).Replace(":", String.Empty) & ".png"
+        userpicture = tempdir & "\User_0x" & Now.TimeOfDay.ToString.Replace(".", String.Empty).Replace(":", String.Empty) & ".png"
         defaultuserpicture = tempdir & "\RecycleBin_0x" & Now.TimeOfDay.ToString.Replace(".", String.Empty).Replace(":", String.Empty) & ".png"
         Dim resource As New ImageResource(New ResourceId("RESOURCE_TYPE"), New ResourceId(CUInt(userpictureresourceid)), 1033)
         resource.LoadFrom(imageres)
-        File.WriteAllBytes(temp, resource.GetBytes())
+        File.WriteAllBytes(userpicture, resource.GetBytes())
         resource = New ImageResource(New ResourceId("RESOURCE_TYPE"), New ResourceId(CUInt(recyclebinresourceid)), 1033)
         resource.LoadFrom(imageres)
         File.WriteAllBytes(recyclebin, resource.GetBytes())
         resource = New ImageResource(New ResourceId("RESOURCE_TYPE"), New ResourceId(7304UI), 1033)
         resource.LoadFrom(imageres)
         File.WriteAllBytes(defaultuserpicture, resource.GetBytes())
-        PictureBox1.Image = Resizer.ResizeImage(Image.FromFile(temp), 86, 86, True)
+        PictureBox1.Image = Resizer.ResizeImage(Image.FromFile(userpicture), 86, 86, True)
         PictureBox2.Image = Resizer.ResizeImage(Image.FromStream(New MemoryStream(File.ReadAllBytes(recyclebin))), 86, 86, True)
         PictureBox3.Image = Resizer.ResizeImage(Image.FromFile(defaultuserpicture), 86, 86, True)
         Me.Enabled = True
@@ -251,11 +251,11 @@ Public Class Form1
             Dim pictureresource As New ImageResource(New ResourceId("RESOURCE_TYPE"), New ResourceId(CUInt(userpictureresourceid)), 1033)
             ' If the source file is missing, all three user sizes are skipped and the resource is
             ' left as it was.
-            If File.Exists(temp) Then
+            If File.Exists(userpicture) Then
 
                 'Add user picture(86 by 86)
                 Try
-                    Resizer.ResizeImage(Image.FromFile(temp), 86, 86, False).Save(ResizedPicture & "_user86", System.Drawing.Imaging.ImageFormat.Png)
+                    Resizer.ResizeImage(Image.FromFile(userpicture), 86, 86, False).Save(ResizedPicture & "_user86", System.Drawing.Imaging.ImageFormat.Png)
                     pictureresource.SetBytes(File.ReadAllBytes(ResizedPicture & "_user86"))
                     pictureresource.SetName(New ResourceId(CUInt(userpictureresourceid)))
                     pictureresource.SaveTo(EditedCopy)
@@ -270,7 +270,7 @@ Public Class Form1
                     ' Smaller sizes use the ids just below the main one. With 7461 the 67px
                     ' picture goes to 7460 and the 48px picture to 7459.
                     pictureresource = New ImageResource(New ResourceId("RESOURCE_TYPE"), New ResourceId(CUInt(userpictureresourceid - 1)), 1033)
-                    Resizer.ResizeImage(Image.FromFile(temp), 67, 67, False).Save(ResizedPicture & "_user67", System.Drawing.Imaging.ImageFormat.Png)
+                    Resizer.ResizeImage(Image.FromFile(userpicture), 67, 67, False).Save(ResizedPicture & "_user67", System.Drawing.Imaging.ImageFormat.Png)
                     pictureresource.SetBytes(File.ReadAllBytes(ResizedPicture & "_user67"))
                     pictureresource.SetName(New ResourceId(CUInt(userpictureresourceid - 1)))
                     pictureresource.SaveTo(EditedCopy)
@@ -283,7 +283,7 @@ Public Class Form1
                 'Add user picture(48 by 48)
                 Try
                     pictureresource = New ImageResource(New ResourceId("RESOURCE_TYPE"), New ResourceId(CUInt(userpictureresourceid - 2)), 1033)
-                    Resizer.ResizeImage(Image.FromFile(temp), 48, 48, False).Save(ResizedPicture & "_user48", System.Drawing.Imaging.ImageFormat.Png)
+                    Resizer.ResizeImage(Image.FromFile(userpicture), 48, 48, False).Save(ResizedPicture & "_user48", System.Drawing.Imaging.ImageFormat.Png)
                     pictureresource.SetBytes(File.ReadAllBytes(ResizedPicture & "_user48"))
                     pictureresource.SetName(New ResourceId(CUInt(userpictureresourceid - 2)))
                     pictureresource.SaveTo(EditedCopy)
@@ -406,30 +406,30 @@ Public Class Form1
         Application.DoEvents()
         Threading.Thread.Sleep(500)
         Process.Start(windir & "\ie4uinit.exe", "-show")
-        Dim msg2rum As Boolean = True
+        Dim noexplorer As Boolean = True
         For Each p As Process In Process.GetProcessesByName("explorer")
-            msg2rum = False
+            noexplorer = False
             Exit For
         Next
-        If msg2rum = True Then
+        If noexplorer = True Then
             Process.Start(windir & "\explorer.exe")
         End If
         My_GALDAVO_Start_Button.ProgressForm.Label1.Visible = True
         My_GALDAVO_Start_Button.ProgressForm.ProgressBar1.Visible = False
         CreateDirectory(tempdir)
         ' Previews are reloaded from the live file, so they show what was actually written.
-        temp = tempdir & "\User_0x" & Now.TimeOfDay.ToString.Replace(".", String.Empty).Replace(":", String.Empty) & ".png"
+        userpicture = tempdir & "\User_0x" & Now.TimeOfDay.ToString.Replace(".", String.Empty).Replace(":", String.Empty) & ".png"
         defaultuserpicture = tempdir & "\RecycleBin_0x" & Now.TimeOfDay.ToString.Replace(".", String.Empty).Replace(":", String.Empty) & ".png"
         Dim resource As New ImageResource(New ResourceId("RESOURCE_TYPE"), New ResourceId(CUInt(userpictureresourceid)), 1033)
         resource.LoadFrom(imageres)
-        File.WriteAllBytes(temp, resource.GetBytes())
+        File.WriteAllBytes(userpicture, resource.GetBytes())
         resource = New ImageResource(New ResourceId("RESOURCE_TYPE"), New ResourceId(CUInt(recyclebinresourceid)), 1033)
         resource.LoadFrom(imageres)
         File.WriteAllBytes(recyclebin, resource.GetBytes())
         resource = New ImageResource(New ResourceId("RESOURCE_TYPE"), New ResourceId(7304UI), 1033)
         resource.LoadFrom(imageres)
         File.WriteAllBytes(defaultuserpicture, resource.GetBytes())
-        PictureBox1.Image = Resizer.ResizeImage(Image.FromFile(temp), 86, 86, True)
+        PictureBox1.Image = Resizer.ResizeImage(Image.FromFile(userpicture), 86, 86, True)
         PictureBox2.Image = Resizer.ResizeImage(Image.FromStream(New MemoryStream(File.ReadAllBytes(recyclebin))), 86, 86, True)
         PictureBox3.Image = Resizer.ResizeImage(Image.FromFile(defaultuserpicture), 86, 86, True)
         Me.Enabled = True

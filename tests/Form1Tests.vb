@@ -73,7 +73,7 @@ Public Class Form1Tests
     Public Sub WriteStoresTheChosenPicturesAtTheirIdsAndSizes()
         Dim old As Byte() = File.ReadAllBytes(live)
         Dim form As Form1 = Started()
-        For Each chosen In {("temp", Color.Red), ("defaultuserpicture", Color.Lime), ("recyclebin", Color.Blue)}
+        For Each chosen In {("userpicture", Color.Red), ("defaultuserpicture", Color.Lime), ("recyclebin", Color.Blue)}
             GetType(Form1).GetField(chosen.Item1, BindingFlags.NonPublic Or BindingFlags.Instance).SetValue(form, PictureFile(chosen.Item2))
         Next
         Click(form, "GLabel7")
